@@ -63,8 +63,7 @@ Public Class MainWnd
             ' A hidden instance is started and flagged, so it is quit only if this tool started
             ' it.
             If oApp Is Nothing Then
-                Dim t As Type = Type.GetTypeFromProgID("Inventor.Application")
-                oApp = System.Activator.CreateInstance(t)
+                oApp = CreateObject("Inventor.Application")
                 oApp.Visible = False
                 bCloseInventorApp = True
             End If
