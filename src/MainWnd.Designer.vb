@@ -32,6 +32,8 @@ Partial Class MainWnd
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents LabelNoiParts As System.Windows.Forms.Label
     Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents btSelectAll As System.Windows.Forms.Button
+    Friend WithEvents btDeselectAll As System.Windows.Forms.Button
 
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -41,6 +43,8 @@ Partial Class MainWnd
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.btnRefresh = New System.Windows.Forms.Button
+        Me.btSelectAll = New System.Windows.Forms.Button
+        Me.btDeselectAll = New System.Windows.Forms.Button
         Me.LabelNoiParts = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
@@ -100,6 +104,8 @@ Partial Class MainWnd
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.btnRefresh)
+        Me.GroupBox2.Controls.Add(Me.btSelectAll)
+        Me.GroupBox2.Controls.Add(Me.btDeselectAll)
         Me.GroupBox2.Controls.Add(Me.LabelNoiParts)
         Me.GroupBox2.Controls.Add(Me.Label6)
         Me.GroupBox2.Controls.Add(Me.Label5)
@@ -124,6 +130,22 @@ Partial Class MainWnd
         Me.btnRefresh.Size = New System.Drawing.Size(96, 24)
         Me.btnRefresh.TabIndex = 18
         Me.btnRefresh.Text = "Refresh list"
+        '
+        'btSelectAll
+        '
+        Me.btSelectAll.Location = New System.Drawing.Point(457, 28)
+        Me.btSelectAll.Name = "btSelectAll"
+        Me.btSelectAll.Size = New System.Drawing.Size(96, 24)
+        Me.btSelectAll.TabIndex = 19
+        Me.btSelectAll.Text = "Select All"
+        '
+        'btDeselectAll
+        '
+        Me.btDeselectAll.Location = New System.Drawing.Point(565, 28)
+        Me.btDeselectAll.Name = "btDeselectAll"
+        Me.btDeselectAll.Size = New System.Drawing.Size(96, 24)
+        Me.btDeselectAll.TabIndex = 20
+        Me.btDeselectAll.Text = "Deselect All"
         '
         'LabelNoiParts
         '

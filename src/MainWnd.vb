@@ -184,11 +184,7 @@ Public Class MainWnd
 
             ' The path is built to match exactly what GetDirectories returns, so each level skips
             ' only its own OldVersions child. CompareTo is case-sensitive.
-            If (strRootDir.EndsWith("\")) Then
-                strOldVersionsDir = strRootDir & "OldVersions"
-            Else
-                strOldVersionsDir = strRootDir & "\OldVersions"
-            End If
+            strOldVersionsDir = System.IO.Path.Combine(strRootDir, "OldVersions")
 
             folderlist = System.IO.Directory.GetDirectories(strRootDir)
 
@@ -493,7 +489,7 @@ Public Class MainWnd
         End If
     End Sub
 
-    Private Sub btSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btSelectAll.Click
         Try
             Dim itm As ListViewItem
             For Each itm In lvDrawData.Items
@@ -503,7 +499,7 @@ Public Class MainWnd
         End Try
     End Sub
 
-    Private Sub btDeselectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btDeselectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btDeselectAll.Click
         Try
             Dim itm As ListViewItem
             For Each itm In lvDrawData.Items
