@@ -318,7 +318,13 @@ Public Class MainWnd
                     cbProjectPath.SelectedIndex = iIndex
                 Else
                     cbProjectPath.Items.Insert(0, OpenFileDialog1.FileName)
-                    cbProjectPath.SelectedIndex = 0
+                    ' Under Mono the selection stays at index 0 through the insert, so setting
+                    ' it again raises no change and the handler is called here instead.
+                    If cbProjectPath.SelectedIndex = 0 Then
+                        cbProjectPath_SelectedIndexChanged(cbProjectPath, EventArgs.Empty)
+                    Else
+                        cbProjectPath.SelectedIndex = 0
+                    End If
                 End If
 
             End If
