@@ -51,10 +51,6 @@ Public Class MainWndTests
         Return oForm.lvDrawData.Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(1).Text).ToArray()
     End Function
 
-    Private Function Host() As Inventor.Application
-        Return GetType(MainWnd).GetField("oApp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)
-    End Function
-
     <Fact>
     Public Sub Start_ListsTheHostsProjectsWithTheActiveOneMarked()
         Assert.Equal(New Object() {"Please select a project file...", Path.Combine(strFolder, "B.ipj"),
@@ -160,7 +156,7 @@ Public Class MainWndTests
     Public Sub Close_RestoresTheHostsOriginalProject()
         Choose("A.ipj")
         Choose("B.ipj")
-        Dim oApp As Inventor.Application = Host()
+        Dim oApp As Inventor.Application = GetType(MainWnd).GetField("oApp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)
         Assert.Equal(Path.Combine(strFolder, "B.ipj"), oApp.FileLocations.FileLocationsFile)
 
         oForm.btClose.PerformClick()
