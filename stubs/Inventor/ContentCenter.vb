@@ -20,7 +20,7 @@ Public Class ContentCenter
         If strRevisions.Count = 0 Then Throw New ArgumentException("The Content Center has no family " & strParts(1) & ".")
         Dim oFamily As New ContentFamily(strParts(1), strRevisions(0), oFileLocations)
         If strParts(2) = "" Then Return oFamily
-        Return New ContentTableRow(strParts(1), strParts(2))
+        Return New ContentTableRow(strParts(2))
     End Function
 End Class
 
@@ -55,11 +55,9 @@ End Class
 ''' One member of a family, as GetContentObject gives it.
 ''' </summary>
 Friend Class ContentTableRow
-    Friend ReadOnly strFamily As String
     Friend ReadOnly strMember As String
 
-    Friend Sub New(ByVal strFamilyName As String, ByVal strMemberId As String)
-        strFamily = strFamilyName
+    Friend Sub New(ByVal strMemberId As String)
         strMember = strMemberId
     End Sub
 End Class
