@@ -95,7 +95,8 @@ Public Class MainWnd
 
 
         Catch ex As Exception
-
+            bFirstLoad = False
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -121,8 +122,8 @@ Public Class MainWnd
                 For Each oDocument In oApp.Documents
                     oDocument.Close(False)
                 Next
+                oApp.FileLocations.FileLocationsFile = strProjectFile
                 strActiveProject = strProjectFile
-                oApp.FileLocations.FileLocationsFile = strActiveProject
             End If
             'Get the workspace for the active project file
             strWorkspace = oApp.FileLocations.Workspace
@@ -148,6 +149,7 @@ Public Class MainWnd
             Next
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Sub getassemblyfiles(ByVal strRootDir As String)
@@ -215,6 +217,8 @@ Public Class MainWnd
 
             'load list view
             'Read all the assembly files in the Inventor Project
+            ' The spare slots beyond the lNoDrawFiles paths found are dropped.
+            ReDim Preserve strDrawFileNames(lNoDrawFiles - 1)
             FileProgressForm.FileProgressBar.Maximum = strDrawFileNames.Length
             ' Silent operation suppresses Inventor dialogs while many files are opened in a batch.
             oApp.SilentOperation = True
@@ -398,6 +402,7 @@ Public Class MainWnd
                             Catch ex As Exception
                                 oLV.BackColor = System.Drawing.Color.Red
                                 oApp.SilentOperation = False
+                                oAssemblyDoc3.Close(False)
                             End Try
                         End If
 
@@ -405,6 +410,7 @@ Public Class MainWnd
                         ' Open returned Nothing leaves the Try through Exit Try and stays checked.
                         oLV.Checked = False
                     Catch ex As System.Exception
+                        oLV.BackColor = System.Drawing.Color.Red
                     End Try
 
                     ' The row colour is the only record of the outcome, so the cached status is
@@ -448,9 +454,10 @@ Public Class MainWnd
             strActiveProject = strActiveProject.Substring(0, strActiveProject.IndexOf(" --- (ACTIVE PROJECT)"))
         End If
 
-        ' A project already scanned is rebuilt from the cache without opening files. Refresh
-        ' always rescans.
+        ' A project already scanned is rebuilt from the cache without opening files, once Inventor
+        ' has it active again. Refresh always rescans.
         If oMap.ContainsKey(strActiveProject) Then
+            getassemblyfilesFromProject(strActiveProject)
             'Get the map that stores information of
             'this project and populate the listview control
             Try

@@ -72,7 +72,7 @@ Public Class MainWndTests
     <Fact>
     Public Sub ChooseScannedProject_RestoresRowsFromTheCacheWithoutOpeningFiles()
         Choose("A.ipj")
-        ' An assembly that can no longer be opened is left checked and white.
+        ' An assembly that can no longer be opened is marked red and left checked.
         File.Delete(Path.Combine(strFolder, "lib/Lib.iam"))
         oForm.btUpdate.PerformClick()
         For Each strFile As String In Directory.GetFiles(strFolder, "*.iam", SearchOption.AllDirectories)
@@ -84,7 +84,18 @@ Public Class MainWndTests
 
         Assert.Equal(4, oForm.lvDrawData.Items.Count)
         Assert.Equal({False, False, False, True}, {Row("Top.iam").Checked, Row("Bad.iam").Checked, Row("Group.iam").Checked, Row("Lib.iam").Checked})
-        Assert.Equal({Color.GreenYellow, Color.Red, Color.GreenYellow, Color.White}, {Row("Top.iam").BackColor, Row("Bad.iam").BackColor, Row("Group.iam").BackColor, Row("Lib.iam").BackColor})
+        Assert.Equal({Color.GreenYellow, Color.Red, Color.GreenYellow, Color.Red}, {Row("Top.iam").BackColor, Row("Bad.iam").BackColor, Row("Group.iam").BackColor, Row("Lib.iam").BackColor})
+    End Sub
+
+    <Fact>
+    Public Sub ChooseScannedProject_CleansItUnderItsOwnProject()
+        Choose("A.ipj")
+        Choose("B.ipj")
+        Choose("A.ipj")
+
+        oForm.btUpdate.PerformClick()
+
+        Assert.Contains("Revision=2", File.ReadAllLines(Path.Combine(strFolder, "ws/bolt.ipt")))
     End Sub
 
     <Fact>
