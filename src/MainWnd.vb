@@ -338,25 +338,23 @@ Public Class MainWnd
 
     Private Sub btUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btUpdate.Click
         Try
-            ' This local hides the field of the same name. The field still holds the project
-            ' Inventor has active.
-            Dim strActiveProject As String = CStr(cbProjectPath.SelectedItem)
-            If (strActiveProject = "Please select a project file...") Then
+            Dim strSelectedProject As String = CStr(cbProjectPath.SelectedItem)
+            If (strSelectedProject = "Please select a project file...") Then
                 Exit Sub
             End If
             ' The marker suffix is stripped so the text matches the project path and the cache
             ' key.
-            If (strActiveProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
-                strActiveProject = strActiveProject.Substring(0, strActiveProject.IndexOf(" --- (ACTIVE PROJECT)"))
+            If (strSelectedProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
+                strSelectedProject = strSelectedProject.Substring(0, strSelectedProject.IndexOf(" --- (ACTIVE PROJECT)"))
             End If
 
             Dim oProjectfileMap As System.Collections.SortedList
 
-            If (oMap.ContainsKey(strActiveProject)) Then
-                oProjectfileMap = CType(oMap(strActiveProject), System.Collections.SortedList)
+            If (oMap.ContainsKey(strSelectedProject)) Then
+                oProjectfileMap = CType(oMap(strSelectedProject), System.Collections.SortedList)
             Else
                 oProjectfileMap = New SortedList()
-                oMap(strActiveProject) = oProjectfileMap
+                oMap(strSelectedProject) = oProjectfileMap
             End If
 
             Dim localcount As Integer
@@ -446,23 +444,23 @@ Public Class MainWnd
         End If
 
         lvDrawData.Items.Clear()
-        Dim strActiveProject As String = CStr(cbProjectPath.SelectedItem)
-        If (strActiveProject = "Please select a project file...") Then
+        Dim strSelectedProject As String = CStr(cbProjectPath.SelectedItem)
+        If (strSelectedProject = "Please select a project file...") Then
             Exit Sub
         End If
-        If (strActiveProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
-            strActiveProject = strActiveProject.Substring(0, strActiveProject.IndexOf(" --- (ACTIVE PROJECT)"))
+        If (strSelectedProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
+            strSelectedProject = strSelectedProject.Substring(0, strSelectedProject.IndexOf(" --- (ACTIVE PROJECT)"))
         End If
 
         ' A project already scanned is rebuilt from the cache without opening files, once Inventor
         ' has it active again. Refresh always rescans.
-        If oMap.ContainsKey(strActiveProject) Then
-            getassemblyfilesFromProject(strActiveProject)
+        If oMap.ContainsKey(strSelectedProject) Then
+            getassemblyfilesFromProject(strSelectedProject)
             'Get the map that stores information of
             'this project and populate the listview control
             Try
                 Dim oProjectfileMap As System.Collections.SortedList
-                oProjectfileMap = CType(oMap(strActiveProject), System.Collections.SortedList)
+                oProjectfileMap = CType(oMap(strSelectedProject), System.Collections.SortedList)
                 Dim iCount As Integer
                 For iCount = 0 To oProjectfileMap.Count - 1
                     Try
@@ -492,7 +490,7 @@ Public Class MainWnd
             Try
                 FileProgressForm = New ProgressIndicatorForm
                 FileProgressForm.Show()
-                getassemblyfilesFromProject(strActiveProject)
+                getassemblyfilesFromProject(strSelectedProject)
                 GetNamesinListForActiveProject()
                 FileProgressForm.Close()
                 FileProgressForm = Nothing
@@ -533,18 +531,18 @@ Public Class MainWnd
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         lvDrawData.Items.Clear()
-        Dim strActiveProject As String = CStr(cbProjectPath.SelectedItem)
-        If (strActiveProject = "Please select a project file...") Then
+        Dim strSelectedProject As String = CStr(cbProjectPath.SelectedItem)
+        If (strSelectedProject = "Please select a project file...") Then
             Exit Sub
         End If
-        If (strActiveProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
-            strActiveProject = strActiveProject.Substring(0, strActiveProject.IndexOf(" --- (ACTIVE PROJECT)"))
+        If (strSelectedProject.EndsWith(" --- (ACTIVE PROJECT)")) Then
+            strSelectedProject = strSelectedProject.Substring(0, strSelectedProject.IndexOf(" --- (ACTIVE PROJECT)"))
         End If
 
         Try
             FileProgressForm = New ProgressIndicatorForm
             FileProgressForm.Show()
-            getassemblyfilesFromProject(strActiveProject)
+            getassemblyfilesFromProject(strSelectedProject)
             GetNamesinListForActiveProject()
             FileProgressForm.Close()
             FileProgressForm = Nothing
