@@ -128,11 +128,11 @@ Public Class MainWnd
             'Get the workspace for the active project file
             strWorkspace = oApp.FileLocations.Workspace
 
-            Dim ipjList As Array = Array.CreateInstance(GetType(String), 0)
-            Dim ipjListpaths As Array = Array.CreateInstance(GetType(String), 0)
+            Dim workgroupList As Array = Array.CreateInstance(GetType(String), 0)
+            Dim workgrouplistpaths As Array = Array.CreateInstance(GetType(String), 0)
             ' lcount is reused for both calls and only the path arrays are read. The workspace is
             ' scanned first, then the workgroups, then the libraries.
-            oApp.FileLocations.Workgroups(lcount, ipjList, ipjListpaths)
+            oApp.FileLocations.Workgroups(lcount, workgroupList, workgrouplistpaths)
 
             Dim libList As Array = Array.CreateInstance(GetType(String), 0)
             Dim liblistpaths As Array = Array.CreateInstance(GetType(String), 0)
@@ -140,8 +140,8 @@ Public Class MainWnd
 
             getassemblyfiles(strWorkspace)
 
-            For localCount = 0 To ipjListpaths.Length - 1
-                getassemblyfiles(ipjListpaths.GetValue(localCount))
+            For localCount = 0 To workgrouplistpaths.Length - 1
+                getassemblyfiles(workgrouplistpaths.GetValue(localCount))
             Next
 
             For localCount = 0 To liblistpaths.Length - 1
