@@ -86,7 +86,6 @@ Public Class MainWnd
                 End If
 
             Next
-            iCount = cbProjectPath.FindStringExact(strActiveProject)
             ' The placeholder is inserted last so it sits at index 0.
             cbProjectPath.Items.Insert(0, "Please select a project file...")
             cbProjectPath.SelectedIndex = 0
@@ -624,7 +623,6 @@ Public Class MainWnd
                 Dim oFamValue As Inventor.Property = oDoc.PropertySets.Item("Content Library Component Properties").Item(3)
                 Dim oRevValue As Inventor.Property = oDoc.PropertySets.Item("Content Library Component Properties").Item(4)
                 Dim sIDValue As String = oDoc.PropertySets.Item("Content Library Component Properties").Item(8).Value
-                Dim oMember As Object = oContentCenter.GetContentObject("v3#" + oFamValue.Value + "#", "")
                 Update_content_part(oFamValue, oRevValue, sIDValue)
             End If
         End If
